@@ -13,7 +13,7 @@ Partial Public Class frmMain
     ''' Startup order matters: the splash shows first, the Windows version, single-instance and
     ''' licence checks come next, and settings are restored only after all three pass.
     ''' </summary>
-    Private Async Sub frmMain_Load(sender As Object, e As EventArgs)
+    Private Async Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim frmSplash As frmInitializing = Nothing
 
@@ -89,7 +89,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Async Sub mnuLockScreen_Click(sender As Object, e As EventArgs)
+    Private Async Sub OnAsLockScreenClick(sender As Object, e As EventArgs) Handles AsLockScreenButton.Click
         Cursor = Cursors.WaitCursor
 
         Try
@@ -106,7 +106,7 @@ Partial Public Class frmMain
 
 #Region " Left menu "
 
-    Private Async Sub mnuScheduleTask_Click(sender As Object, e As EventArgs)
+    Private Async Sub mnuScheduleTask_Click(sender As Object, e As EventArgs) Handles AutoChangeButton.Click
 
         Cursor = Cursors.WaitCursor
 

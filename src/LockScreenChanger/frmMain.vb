@@ -18,7 +18,7 @@ Partial Public Class frmMain
         InitializeComponent()
 
     End Sub
-    Private Async Sub OnFormLoad(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Async Sub OnFormLoad(sender As Object, e As EventArgs)
         Try
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
             W8MPCL.DPI.SetBarHeight(MainToolbar, True)
@@ -142,7 +142,7 @@ Partial Public Class frmMain
 
         End Try
         Try
-            _allowDuplicates = _settings(Core.Folder.Setting.XMLNodeNAme.MainForm.AllowDuplicateFiles)
+            _allowDuplicates = _settings(Core.Folder.Setting.XMLNodeNAme.MainForm.AddBingImages)
 
         Catch ex As Exception
 
@@ -208,8 +208,8 @@ Partial Public Class frmMain
         Cursor = Cursors.WaitCursor
 
         Try
-            If W8MPCL.TaskScheduler.DeleteTask(Core.ProjectHost.AppInfo.Info.Title) = True Then
-                MessageBox.Show(Import.STR_MsgAutomaticallyStopped, Core.ProjectHost.AppInfo.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If W8MPCL.TaskScheduler.DeleteTask(My.Application.Info.Title) = True Then
+                MessageBox.Show(Import.STR_MsgAutomaticallyStopped, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As Exception
 
@@ -229,8 +229,8 @@ Partial Public Class frmMain
 
         End Try
 
-        ' Starts in the parent of the system directory, with STR_FolderPath appended.
-        FileOpenDialog.InitialDirectory = Directory.GetParent(Environment.SystemDirectory).ToString & Import.STR_FolderPath
+        ' Starts in the Windows folder, with STR_FolderPath appended.
+        FileOpenDialog.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Windows) & Import.STR_FolderPath
 
         FileOpenDialog.Filter = Import.STR_FilterBrowseFile
 
@@ -306,9 +306,9 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub OnAddBingImagesClick(sender As Object, e As EventArgs) Handles AddBingImagesButton.Click
         Dim strBingFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData).ToString & Import.STR_BingFolder
-        If File.Exists(strBingFolder) = False Then
+        If Directory.Exists(strBingFolder) = False Then
             If Core.AppStartup.StartHidden = False Then
-                MessageBox.Show(Import.STR_MsgHaveNotFoundBingFolder, Core.ProjectHost.AppInfo.Info.Title, MessageBoxButtons.OK)
+                MessageBox.Show(Import.STR_MsgHaveNotFoundBingFolder, My.Application.Info.Title, MessageBoxButtons.OK)
             End If
             Exit Sub
         Else
@@ -350,7 +350,7 @@ Partial Public Class frmMain
     ''' in the list and in the saved file list.
     ''' </summary>
     Private Sub OnDeleteSelectedFilesClick(sender As Object, e As EventArgs) Handles DeleteSelectedFilesButton.Click
-        If MessageBox.Show(Import.STR_MsgDeleteLongFiles, Core.ProjectHost.AppInfo.Info.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+        If MessageBox.Show(Import.STR_MsgDeleteLongFiles, My.Application.Info.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             Try
                 For index = Me.ImageBrowser.SelectedItems.Count - 1 To 0 Step -1
                     IO.File.Delete(Me.ImageBrowser.SelectedItems.Item(index).FilePath & Import.STR_pathForSaparatedPath & Me.ImageBrowser.SelectedItems.Item(index).Text)
@@ -578,7 +578,7 @@ Partial Public Class frmMain
             End If
 
             LabelTotalFiles.Text = Import.STR_TotalFiles & CType(Me.ImageBrowser.Items.Count, String)
-            If _lastSelectedIndex > Me.ImageBrowser.Items.Count Then
+            If _lastSelectedIndex > Me.ImageBrowser.Items.Count - 1 Then
                 _lastSelectedIndex = 0
             End If
         Catch ex As Exception

@@ -2,19 +2,19 @@ Option Compare Text
 
 Namespace LockScreenChanger
 Public Class frmOptions
-    Private Settings As New Core.LockScreenHelper.LockScreenSettings
+    Private Settings As New Core.LockScreenHelper.ImageSetter
     Private Sub frmOptions_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' Option Compare Text makes these Case matches ignore case, so "Random" and "random"
             ' both match.
             Select Case Settings.rawSort
-                Case Core.LockScreenHelper.LockScreenSettings.EnumSort.Order.ToString.ToLower
-                    OrderComboBox.Text = Core.LockScreenHelper.LockScreenSettings.EnumSort.Order.ToString
-                Case Core.LockScreenHelper.LockScreenSettings.EnumSort.Random.ToString.ToLower
-                    OrderComboBox.Text = Core.LockScreenHelper.LockScreenSettings.EnumSort.Random.ToString
+                Case Core.LockScreenHelper.ImageSetter.EnumSort.Order.ToString.ToLower
+                    OrderComboBox.Text = Core.LockScreenHelper.ImageSetter.EnumSort.Order.ToString
+                Case Core.LockScreenHelper.ImageSetter.EnumSort.Random.ToString.ToLower
+                    OrderComboBox.Text = Core.LockScreenHelper.ImageSetter.EnumSort.Random.ToString
                 Case Else
                     ' An empty or unknown stored value falls back to Order.
-                    OrderComboBox.Text = Core.LockScreenHelper.LockScreenSettings.EnumSort.Order.ToString
+                    OrderComboBox.Text = Core.LockScreenHelper.ImageSetter.EnumSort.Order.ToString
             End Select
 
             ' A non-boolean stored value throws here, skipping the next line.
