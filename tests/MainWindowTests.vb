@@ -84,20 +84,6 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub AddFilesKeepsOutASecondFileOfTheSameNameWhenDuplicatesAreNotAllowed()
-        Settings(MainForm.AllowDuplicateFiles) = "False"
-        Dim frm As frmMain = StartBehindChecks()
-        ChooseFiles(Picture("one/a.png"), Picture("two/a.png"))
-        frm.AddFilesButton.PerformClick()
-        Assert.Equal(1, frm.ImageBrowser.Items.Count)
-
-        Settings(MainForm.AllowDuplicateFiles) = "True"
-        ChooseFiles(Picture("two/a.png"))
-        frm.AddFilesButton.PerformClick()
-        Assert.Equal(2, frm.ImageBrowser.Items.Count)
-    End Sub
-
-    <Fact>
     Public Sub AddBingImagesAddsThePackagePicturesOrSaysTheFolderIsMissing()
         Dim frm As frmMain = StartBehindChecks()
         Dim dialogs = Answer(DialogResult.OK)

@@ -192,9 +192,11 @@ Namespace DevComponents.DotNetBar
             End Set
         End Property
 
-        ' While the bar itself is hidden, Control.Visible is False whatever the program set.
+        ' While the bar is hidden, Control.Visible is False whatever the program set; while the item
+        ' is in the overflow, the strip itself hid the control.
         Friend Sub SyncVisible()
-            If ToolItem.Owner IsNot Nothing AndAlso ToolItem.Owner.Visible Then ToolItem.Available = Control.Visible
+            If ToolItem.Owner IsNot Nothing AndAlso ToolItem.Owner.Visible AndAlso
+               (Not ToolItem.Available OrElse ToolItem.Placement = ToolStripItemPlacement.Main) Then ToolItem.Available = Control.Visible
         End Sub
     End Class
 
@@ -203,14 +205,14 @@ Namespace DevComponents.DotNetBar
         Inherits System.ComponentModel.Component
 
         Private ReadOnly _infos As New Dictionary(Of BaseItem, SuperTooltipInfo)
-        Private ReadOnly _label As New ToolStripLabel() With {.AutoSize = False, .TextImageRelation = TextImageRelation.TextAboveImage, .ImageScaling = ToolStripItemImageScaling.None}
+        Private ReadOnly _host As New ToolStripControlHost(New Label() With {.TextAlign = ContentAlignment.TopLeft, .ImageAlign = ContentAlignment.BottomCenter}) With {.AutoSize = False}
         Private ReadOnly _popup As New ToolStripDropDown() With {.AutoClose = False}
 
         Public Property HoverDelayMultiplier As Integer
         Public Property TooltipDuration As Integer
 
         Public Sub New()
-            _popup.Items.Add(_label)
+            _popup.Items.Add(_host)
         End Sub
 
         Public Sub SetSuperTooltip(item As BaseItem, info As SuperTooltipInfo)
@@ -228,9 +230,9 @@ Namespace DevComponents.DotNetBar
         End Function
 
         Private Sub ShowPopup(info As SuperTooltipInfo)
-            _label.Text = info.HeaderText
-            _label.Image = info.BodyImage
-            _label.Size = info.CustomSize
+            _host.Text = info.HeaderText
+            CType(_host.Control, Label).Image = info.BodyImage
+            _host.Size = info.CustomSize
             _popup.Show(Cursor.Position + New Size(0, 20))
         End Sub
     End Class
