@@ -188,6 +188,8 @@ Namespace DevComponents.DotNetBar
             End Get
             Set(value As Control)
                 ToolItem = New ToolStripControlHost(value)
+                ' Mono's finalizer of the host disposes the control and lays the bar out, which fails at exit.
+                GC.SuppressFinalize(ToolItem)
                 AddHandler value.VisibleChanged, Sub() SyncVisible()
             End Set
         End Property
