@@ -1,7 +1,7 @@
 ' Stand-in for the Manina.Windows.Forms ImageListView control: a small owner-drawn picture browser
 ' written from the calls in frmMain.vb, frmMain.2.vb and frmMain.Designer.vb; only the members the
 ' program calls.
-Namespace Global.Manina.Windows.Forms
+Namespace Manina.Windows.Forms
 
     Public Enum View
         Thumbnails
