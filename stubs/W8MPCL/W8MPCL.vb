@@ -92,12 +92,28 @@ Namespace W8MPCL
     End Class
 
     Public Class InstanceRunning
-        ''' <summary>True when another copy of this program is already running.</summary>
+        ''' <summary>
+        ''' True when another copy of this program is already running. Under Mono another copy is named after the
+        ''' runtime (mono-sgen), so the command lines (/proc) that start the same runtime are searched for the program.
+        ''' </summary>
         Public Shared ReadOnly Property InstanceRunning As Boolean
             Get
-                Return Process.GetProcessesByName(Process.GetCurrentProcess().ProcessName).Length > 1
+                Dim current As Process = Process.GetCurrentProcess()
+                Dim strProgram As String = IO.Path.GetFileName(Reflection.Assembly.GetEntryAssembly().Location)
+                Dim strRuntime As String = CommandLine(current.Id).FirstOrDefault()
+                Return Process.GetProcessesByName(current.ProcessName).Length > 1 OrElse
+                    Process.GetProcesses().Any(Function(p) p.Id <> current.Id AndAlso CommandLine(p.Id).FirstOrDefault() = strRuntime AndAlso
+                                                   CommandLine(p.Id).Any(Function(a) IO.Path.GetFileName(a) = strProgram))
             End Get
         End Property
+
+        Private Shared Function CommandLine(intId As Integer) As String()
+            Try
+                Return IO.File.ReadAllText("/proc/" & intId & "/cmdline").Split(ControlChars.NullChar)
+            Catch ex As Exception
+                Return {}
+            End Try
+        End Function
     End Class
 
     Public Class RegisterPWDOK
