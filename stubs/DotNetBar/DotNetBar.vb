@@ -55,6 +55,9 @@ Namespace DevComponents.DotNetBar
         End Sub
 
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+            For Each button In Items.OfType(Of ButtonItem)()
+                button.UseToolbarButton()
+            Next
             Dim all = ToToolItems(Items)
             Dim near = all.Where(Function(t) t.Alignment = ToolStripItemAlignment.Left)
             ' Right aligned items are laid out from the right edge, so the first one goes rightmost.
@@ -72,8 +75,8 @@ Namespace DevComponents.DotNetBar
                 If item.BeginGroup Then result.Add(New ToolStripSeparator())
                 result.Add(item.ToolItem)
                 Dim button = TryCast(item, ButtonItem)
-                If button IsNot Nothing Then
-                    CType(button.ToolItem, ToolStripMenuItem).DropDownItems.AddRange(ToToolItems(button.SubItems).ToArray())
+                If button IsNot Nothing AndAlso button.SubItems.Count > 0 Then
+                    CType(button.ToolItem, ToolStripDropDownItem).DropDownItems.AddRange(ToToolItems(button.SubItems).ToArray())
                 End If
                 If far Then result.Last().Alignment = ToolStripItemAlignment.Right
             Next
@@ -147,6 +150,18 @@ Namespace DevComponents.DotNetBar
 
         Public Sub New()
             ToolItem = New ToolStripMenuItem()
+            AddHandler ToolItem.Click, Sub(sender, e) RaiseEvent Click(Me, e)
+        End Sub
+
+        ''' <summary>On a bar, rather than in a menu, the button is a compact toolbar button.</summary>
+        Friend Sub UseToolbarButton()
+            Dim menuItem As ToolStripItem = ToolItem
+            ToolItem = If(SubItems.Count = 0, New ToolStripButton(), CType(New ToolStripDropDownButton(), ToolStripItem))
+            ToolItem.Text = menuItem.Text
+            ToolItem.Image = menuItem.Image
+            ToolItem.ImageScaling = ToolStripItemImageScaling.None
+            ToolItem.ToolTipText = menuItem.ToolTipText
+            ToolItem.Enabled = menuItem.Enabled
             AddHandler ToolItem.Click, Sub(sender, e) RaiseEvent Click(Me, e)
         End Sub
 
