@@ -62,6 +62,36 @@ Public Class LockScreenTests
     End Sub
 
     <Fact>
+    Public Sub SetWithThePictureGoneFromDiskKeepsTheLockScreen()
+        Dim strFiles As String() = SavedPictures("a.png", "b.png")
+        Dim frm As frmMain = StartBehindChecks()
+        Answer(DialogResult.OK)
+        frm.AsLockScreenButton.PerformClick()
+        Dim bytesSet As Byte() = LockScreenBytes()
+        IO.File.Delete(strFiles(0))
+
+        Dim dialogs = Answer(DialogResult.OK)
+        frm.AsLockScreenButton.PerformClick()
+
+        Assert.Single(dialogs)
+        Assert.Equal(bytesSet, LockScreenBytes())
+    End Sub
+
+    <Fact>
+    Public Sub AutomaticallyChangeAfterTheLastPictureWasRemovedStartsFromTheFirst()
+        Dim strFiles As String() = SavedPictures("a.png", "b.png", "c.png")
+        Settings(MainForm.CurrentImage) = "2"
+        Dim frm As frmMain = StartBehindChecks()
+        frm.DeleteSelectedImageButton.PerformClick()
+
+        Answer(DialogResult.OK)
+        frm.AutoChangeButton.PerformClick()
+
+        Assert.Equal(IO.File.ReadAllBytes(strFiles(0)), LockScreenBytes())
+        Assert.Equal("1", Settings(MainForm.CurrentImage))
+    End Sub
+
+    <Fact>
     Public Sub HiddenStartAppliesTheSavedPictureAndMovesOnInOrder()
         Dim strFiles As String() = SavedPictures("a.png", "b.png", "c.png")
         Settings(MainForm.CurrentImage) = "2"
