@@ -129,7 +129,7 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub PreviewHandsTheSelectedFileToTheSystem()
+    Public Sub PreviewAndDoubleClickHandTheFileToTheSystem()
         ' Mono runs an executable file itself rather than handing it to xdg-open, so this "picture" records that it was opened.
         Dim strOpened As String = IO.Path.Combine(DataFolder, "opened")
         Dim strFile As String = Picture("a.png")
@@ -142,9 +142,10 @@ Public Class MainWindowTests
         frm.ImageBrowser.Items(0).Selected = False
         frm.PreviewMenuItem.PerformClick()
         CallMember(frm, "OnPreviewClick", Nothing, Nothing)
+        CallMember(frm.ImageBrowser, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
 
         Threading.Thread.Sleep(2000)
-        Assert.Equal({"opened"}, IO.File.ReadAllLines(strOpened))
+        Assert.Equal({"opened", "opened"}, IO.File.ReadAllLines(strOpened))
     End Sub
 
     <Fact>
