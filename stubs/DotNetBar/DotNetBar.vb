@@ -62,9 +62,6 @@ Namespace DevComponents.DotNetBar
             Dim near = all.Where(Function(t) t.Alignment = ToolStripItemAlignment.Left)
             ' Right aligned items are laid out from the right edge, so the first one goes rightmost.
             MyBase.Items.AddRange(near.Concat(all.Where(Function(t) t.Alignment = ToolStripItemAlignment.Right).Reverse()).ToArray())
-            For Each button In Items.OfType(Of ButtonItem)()
-                If button.ImageFixedSize <> Size.Empty Then ImageScalingSize = button.ImageFixedSize
-            Next
         End Sub
 
         Friend Shared Function ToToolItems(items As List(Of BaseItem)) As List(Of ToolStripItem)
