@@ -23,10 +23,15 @@ Public Class OptionsTests
 
         Dim frm As frmMain = StartBehindChecks()
         Assert.Equal({"bing.jpg"}, Names(frm))
-        ChooseFiles(Picture("one/a.png"), Picture("two/a.png"))
+        Dim strA As String = Picture("one/a.png"), strOtherA As String = Picture("two/a.png")
+        ChooseFiles(strA, strA, strOtherA)
         frm.AddFilesButton.PerformClick()
-        Assert.Equal({"bing.jpg", "a.png"}, Names(frm))
+        Assert.Equal({"bing.jpg", "a.png", "a.png"}, Names(frm))
         Assert.Equal("Random", Field(frm, "_sortOrder"))
+
+        ' A second start adds the Bing picture already listed no more.
+        Assert.Equal({"bing.jpg", "a.png", "a.png"}, Names(StartBehindChecks()))
+        Assert.Equal({strBing, strA, strOtherA}, SavedList())
 
         dlg = New frmOptions
         dlg.Show()

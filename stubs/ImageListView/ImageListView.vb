@@ -84,11 +84,10 @@ Namespace Manina.Windows.Forms
             End Get
         End Property
 
-        ''' <summary>Adds the picture at path; with AllowDuplicateFileNames False a file name already listed is skipped.</summary>
+        ''' <summary>Adds the picture at path; with AllowDuplicateFileNames False a path already listed is skipped.</summary>
         Public Sub Add(path As String)
             Dim full As String = IO.Path.GetFullPath(path.Replace("\"c, IO.Path.DirectorySeparatorChar))
-            Dim name As String = IO.Path.GetFileName(full)
-            If Not _owner.AllowDuplicateFileNames AndAlso _list.Exists(Function(i) String.Equals(i.Text, name, StringComparison.OrdinalIgnoreCase)) Then Return
+            If Not _owner.AllowDuplicateFileNames AndAlso _list.Exists(Function(i) i.FileName = full) Then Return
             _list.Add(New ImageListViewItem(_owner, full))
             _owner.ContentChanged()
         End Sub
@@ -150,7 +149,7 @@ Namespace Manina.Windows.Forms
         End Sub
 
         Public ReadOnly Property Items As ImageListViewItemCollection
-        Public Property AllowDuplicateFileNames As Boolean = True
+        Public Property AllowDuplicateFileNames As Boolean
         Public Property DefaultImage As Image
         Public Property ErrorImage As Image
         Public Property HeaderFont As Font
