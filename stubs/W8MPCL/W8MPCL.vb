@@ -102,8 +102,8 @@ Namespace W8MPCL
                 Dim strProgram As String = IO.Path.GetFileName(Reflection.Assembly.GetEntryAssembly().Location)
                 Dim strRuntime As String = CommandLine(current.Id).FirstOrDefault()
                 Return Process.GetProcessesByName(current.ProcessName).Length > 1 OrElse
-                    Process.GetProcesses().Any(Function(p) p.Id <> current.Id AndAlso CommandLine(p.Id).FirstOrDefault() = strRuntime AndAlso
-                                                   CommandLine(p.Id).Any(Function(a) IO.Path.GetFileName(a) = strProgram))
+                    Process.GetProcesses().Where(Function(p) p.Id <> current.Id).Select(Function(p) CommandLine(p.Id)).Any(
+                        Function(args) args.FirstOrDefault() = strRuntime AndAlso args.Any(Function(a) IO.Path.GetFileName(a) = strProgram))
             End Get
         End Property
 
