@@ -91,7 +91,7 @@ Partial Module LockScreenHelper
             End Set
         End Property
 
-        ''' <summary>"True" when the same file name may not be added twice: the opposite of AllowDuplicateFiles.</summary>
+        ''' <summary>"True" when the same picture (path) may not be added twice: the opposite of AllowDuplicateFiles.</summary>
         Public Property preventDuplicateDownloads As String
             Get
                 Return (Item(Folder.Setting.XMLNodeNAme.MainForm.AllowDuplicateFiles) = Boolean.FalseString).ToString()
