@@ -38,13 +38,15 @@ Partial Public Class frmMain
 
         FixBarHeight()
 
-        ' Answering Yes clears both startup flags and loading continues; No closes the form.
+        ' Answering Yes clears both startup flags and loading continues; No closes the form and
+        ' loading stops.
         If _settings.AutoRun OrElse _settings.KeepAtBoot Then
             If MessageBox.Show(MessageResources.GetString(5884), My.Application.Info.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 _settings.AutoRun = False
                 _settings.KeepAtBoot = False
             Else
                 Close()
+                Exit Sub
             End If
         End If
 

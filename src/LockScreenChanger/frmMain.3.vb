@@ -40,12 +40,13 @@ Partial Public Class frmMain
         ' Check for direct update
         If PropUpdater.StartupUpdate OrElse PropUpdater.FakeupdateAvailable Then
             ' Answering Yes clears both update flags so the prompt does not repeat; answering No
-            ' closes the form.
+            ' closes the form and loading stops.
             If MessageBox.Show(SpChar(5927), AppHost.AppInfo.Info.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                 PropUpdater.StartupUpdate = False
                 PropUpdater.FakeupdateAvailable = False
             Else
                 Me.Close()
+                Exit Sub
             End If
         End If
 

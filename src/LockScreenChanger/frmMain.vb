@@ -401,6 +401,7 @@ Partial Public Class frmMain
         Dim oriImg As System.Drawing.Image = _settings.GetLockScreenImage()
         If oriImg IsNot Nothing Then
             Dim tmbImg = oriImg.GetThumbnailImage(625, 365, Nothing, Nothing)
+            oriImg.Dispose()
 
             HoverTooltip.SetSuperTooltip(CurrentLockScreenLabel, New DevComponents.DotNetBar.SuperTooltipInfo(Import.STR_CurrentLockScreen, "", "", tmbImg, Nothing, DevComponents.DotNetBar.eTooltipColor.System, True, False, New Size(640, 400)))
 

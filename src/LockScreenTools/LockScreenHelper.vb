@@ -14,7 +14,7 @@ Module LockScreenHelper
             Dim iFileCount As Integer
             Dim lockScreenFile As StorageFile
 
-            ' Any failure here is swallowed, so the caller is not told when the image was not set.
+            ' Any failure here is passed on, so the caller is told when the image was not set.
             Try
 
                 ' Images already under the Pictures folder are used in place without a copy.
@@ -56,6 +56,7 @@ Module LockScreenHelper
                 End If
 
             Catch ex As Exception
+                Throw
             End Try
 
         End Function
