@@ -12,7 +12,7 @@ Public Class MainWindowTests
         Settings.lPhotoList(False) = New ArrayList From {Picture("a.png"), IO.Path.Combine(DataFolder, "gone.png"), Picture("b.png"), Picture("c.png")}
         Settings(MainForm.CurrentImage) = "2"
         Settings(MainForm.View) = Import.STR_PaneView
-        Settings(MainForm.ThumbnailSize) = Import.STR_SortByLastWrittenDate
+        Settings(MainForm.ThumbnailSize) = Import.STR_ThumbnailSize48
         Settings(MainForm.Renderer) = "TilesRenderer"
 
         Dim frm As frmMain = StartBehindChecks()
@@ -158,7 +158,7 @@ Public Class MainWindowTests
         Assert.True(Shown(frm.ThumbnailSizeComboBox) AndAlso Shown(frm.RendererComboBox))
         frm.RendererComboBox.SelectedIndex = frm.RendererComboBox.FindStringExact("TilesRenderer")
         Assert.Equal("TilesRenderer", Field(frm.ImageBrowser, "_renderer").GetType().Name)
-        frm.ThumbnailSizeComboBox.SelectedItem = Import.STR_SortByID
+        frm.ThumbnailSizeComboBox.SelectedItem = Import.STR_ThumbnailSize256
         Assert.Equal(New Size(256, 256), frm.ImageBrowser.ThumbnailSize)
 
         frm.ViewComboBox.SelectedItem = Import.STR_DetailsView
@@ -166,7 +166,7 @@ Public Class MainWindowTests
         frm.ViewComboBox.SelectedItem = Import.STR_ThumbnailsView
         Assert.False(Shown(frm.ThumbnailSizeComboBox))
 
-        Assert.Equal({Import.STR_ThumbnailsView, Import.STR_SortByID, "TilesRenderer"}, {Settings(MainForm.View), Settings(MainForm.ThumbnailSize), Settings(MainForm.Renderer)})
+        Assert.Equal({Import.STR_ThumbnailsView, Import.STR_ThumbnailSize256, "TilesRenderer"}, {Settings(MainForm.View), Settings(MainForm.ThumbnailSize), Settings(MainForm.Renderer)})
     End Sub
 
     <Fact>

@@ -36,32 +36,32 @@ Partial Public Class frmMain
     Private Sub PopulateViewOptions()
         With ImageBrowser
             .SetColumnHeader(ColumnType.Name, Import.STR_ColumnName, 150, 0, True)
-            .SetColumnHeader(ColumnType.FilePath, Import.STR_ColumnlPath, 350, 1, True)
+            .SetColumnHeader(ColumnType.FilePath, Import.STR_ColumnPath, 350, 1, True)
             .SetColumnHeader(ColumnType.FileName, Import.STR_ColumnFileName, 100, 2, True)
             .SetColumnHeader(ColumnType.FileType, Import.STR_ColumnFileType, 150, 3)
         End With
 
         Try
-            Dim collectionSort As New ArrayList
+            Dim collectionSize As New ArrayList
 
-            collectionSort.Add(Import.STR_SortByCreationDate)
+            collectionSize.Add(Import.STR_ThumbnailSize32)
 
-            collectionSort.Add(Import.STR_SortByLastWrittenDate)
+            collectionSize.Add(Import.STR_ThumbnailSize48)
 
-            collectionSort.Add(Import.STR_SortByLastAccessDate)
+            collectionSize.Add(Import.STR_ThumbnailSize64)
 
-            collectionSort.Add(Import.STR_SortByFileName)
+            collectionSize.Add(Import.STR_ThumbnailSize96)
 
-            collectionSort.Add(Import.STR_SortByDimension)
+            collectionSize.Add(Import.STR_ThumbnailSize128)
 
-            collectionSort.Add(Import.STR_SortByID)
+            collectionSize.Add(Import.STR_ThumbnailSize256)
 
-            W8MPCL.ComboBoxSetting.AddDataToComboBox(ThumbnailSizeComboBox, collectionSort)
+            W8MPCL.ComboBoxSetting.AddDataToComboBox(ThumbnailSizeComboBox, collectionSize)
 
             'Select last used thumbnail size
             Dim tmpComboBoxSize As String = _settings(Core.Folder.Setting.XMLNodeNAme.MainForm.ThumbnailSize)
 
-            W8MPCL.ComboBoxSetting.MatchComboBoxValueMemberOrDisplayMember(ThumbnailSizeComboBox, True, False, tmpComboBoxSize, Import.STR_SortByDimension)
+            W8MPCL.ComboBoxSetting.MatchComboBoxValueMemberOrDisplayMember(ThumbnailSizeComboBox, True, False, tmpComboBoxSize, Import.STR_ThumbnailSize128)
 
         Catch ex As Exception
         End Try
@@ -312,7 +312,7 @@ Partial Public Class frmMain
             End If
             Exit Sub
         Else
-            Dim strBingPackageFolder = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData).ToString & Import.STR_BingPackecgeFolder
+            Dim strBingPackageFolder = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData).ToString & Import.STR_BingPackageFolder
 
             For Each packageFolder In Directory.GetDirectories(strBingPackageFolder, Import.STR_formatBingFolderName)
                 AddFilesFromFolder(packageFolder)
@@ -350,10 +350,10 @@ Partial Public Class frmMain
     ''' in the list and in the saved file list.
     ''' </summary>
     Private Sub OnDeleteSelectedFilesClick(sender As Object, e As EventArgs) Handles DeleteSelectedFilesButton.Click
-        If MessageBox.Show(Import.STR_MsgDeleteLongFiles, My.Application.Info.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+        If MessageBox.Show(Import.STR_MsgDeleteSelectedFiles, My.Application.Info.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             Try
                 For index = Me.ImageBrowser.SelectedItems.Count - 1 To 0 Step -1
-                    IO.File.Delete(Me.ImageBrowser.SelectedItems.Item(index).FilePath & Import.STR_pathForSaparatedPath & Me.ImageBrowser.SelectedItems.Item(index).Text)
+                    IO.File.Delete(Me.ImageBrowser.SelectedItems.Item(index).FilePath & Import.STR_PathSeparator & Me.ImageBrowser.SelectedItems.Item(index).Text)
                 Next
                 OnRemoveClick(Nothing, Nothing)
             Catch ex As Exception
@@ -565,7 +565,7 @@ Partial Public Class frmMain
                 RemoveMenuItem.Enabled = True
                 AsLockScreenButton.Enabled = True
                 SetAsLockScreenMenuItem.Enabled = True
-                LabelSelectedFile.Text = Import.STR_Path & Me.ImageBrowser.SelectedItems.Item(0).FilePath & Import.STR_pathForSaparatedPath & Me.ImageBrowser.SelectedItems.Item(0).Text
+                LabelSelectedFile.Text = Import.STR_Path & Me.ImageBrowser.SelectedItems.Item(0).FilePath & Import.STR_PathSeparator & Me.ImageBrowser.SelectedItems.Item(0).Text
                 _lastSelectedIndex = Me.ImageBrowser.SelectedItems.Item(0).Index
             ElseIf Me.ImageBrowser.SelectedItems.Count > 1 Then
                 PreviewButton.Enabled = False
@@ -574,7 +574,7 @@ Partial Public Class frmMain
                 RemoveMenuItem.Enabled = True
                 AsLockScreenButton.Enabled = False
                 SetAsLockScreenMenuItem.Enabled = False
-                LabelSelectedFile.Text = Import.STR_Path & Me.ImageBrowser.SelectedItems.Item(0).FilePath & Import.STR_pathForSaparatedPath & Me.ImageBrowser.SelectedItems.Item(0).Text
+                LabelSelectedFile.Text = Import.STR_Path & Me.ImageBrowser.SelectedItems.Item(0).FilePath & Import.STR_PathSeparator & Me.ImageBrowser.SelectedItems.Item(0).Text
                 _lastSelectedIndex = Me.ImageBrowser.SelectedItems.Item(0).Index
             End If
 
