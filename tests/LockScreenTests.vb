@@ -145,7 +145,7 @@ Public Class LockScreenTests
         Dim previous As IO.TextWriter = Console.Out
         Console.SetOut(output)
         Try
-            frm.EffectButton.PerformClick()
+            frm.LockSystemButton.PerformClick()
         Finally
             Console.SetOut(previous)
         End Try

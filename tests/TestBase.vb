@@ -55,10 +55,10 @@ Public MustInherit Class TestBase
             Else
                 CallMember(frm, "UpdateControlStates")
             End If
-            If CBool(Field(frm, "_allowDuplicates")) Then CallMember(frm, "OnAddBingImagesClick", Nothing, Nothing)
+            If CBool(Field(frm, "_addBingImages")) Then CallMember(frm, "OnAddBingImagesClick", Nothing, Nothing)
         Else
             CType(CallMember(frm, "RunStateUpdateAsync", True), Task).Wait()
-            If CBool(Field(frm, "_allowDuplicates")) Then CallMember(frm, "OnAddBingImagesClick", Nothing, Nothing)
+            If CBool(Field(frm, "_addBingImages")) Then CallMember(frm, "OnAddBingImagesClick", Nothing, Nothing)
             frm.Close()
         End If
         frm.GetType().GetField("_persistSettings", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, True)

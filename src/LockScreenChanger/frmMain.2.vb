@@ -66,7 +66,7 @@ Partial Public Class frmMain
                 UpdateControlStates()
             End If
 
-            If _allowDuplicates Then
+            If _addBingImages Then
                 OnAddBingImagesClick(Nothing, Nothing)
             End If
         Else
@@ -74,7 +74,7 @@ Partial Public Class frmMain
             ' the form.
             Await RunStateUpdateAsync(True)
 
-            If _allowDuplicates Then
+            If _addBingImages Then
                 OnAddBingImagesClick(Nothing, Nothing)
             End If
 

@@ -54,7 +54,7 @@ Partial Class frmMain
         Me.DeleteSelectedImageButton = New DevComponents.DotNetBar.ButtonItem()
         Me.DeleteSelectedFilesButton = New DevComponents.DotNetBar.ButtonItem()
         Me.PreviewButton = New DevComponents.DotNetBar.ButtonItem()
-        Me.EffectButton = New DevComponents.DotNetBar.ButtonItem()
+        Me.LockSystemButton = New DevComponents.DotNetBar.ButtonItem()
         Me.OptionsButton = New DevComponents.DotNetBar.ButtonItem()
         Me.ExitButton = New DevComponents.DotNetBar.ButtonItem()
         Me.OtherBar = New DevComponents.DotNetBar.Bar()
@@ -153,7 +153,7 @@ Partial Class frmMain
         '
         Me.MainToolbar.Dock = System.Windows.Forms.DockStyle.Top
         Me.MainToolbar.Font = New System.Drawing.Font("Segoe UI", 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.MainToolbar.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.AutoChangeButton, Me.StopButton, Me.AsLockScreenButton, Me.AddButton, Me.RemoveButton, Me.PreviewButton, Me.EffectButton, Me.OptionsButton, Me.ExitButton})
+        Me.MainToolbar.Items.AddRange(New DevComponents.DotNetBar.BaseItem() {Me.AutoChangeButton, Me.StopButton, Me.AsLockScreenButton, Me.AddButton, Me.RemoveButton, Me.PreviewButton, Me.LockSystemButton, Me.OptionsButton, Me.ExitButton})
         Me.MainToolbar.Location = New System.Drawing.Point(0, 0)
         Me.MainToolbar.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.MainToolbar.Name = "Bar1"
@@ -257,14 +257,14 @@ Partial Class frmMain
         Me.PreviewButton.Text = "Preview"
         Me.PreviewButton.Tooltip = "Preview your lock screen image"
         '
-        'EffectButton
+        'LockSystemButton
         '
-        Me.EffectButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
-        Me.EffectButton.Image = CType(resources.GetObject("btiEffect.Image"), System.Drawing.Image)
-        Me.EffectButton.ImageFixedSize = New System.Drawing.Size(24, 24)
-        Me.EffectButton.Name = "btiEffect"
-        Me.EffectButton.Text = "Lock PC now"
-        Me.EffectButton.Tooltip = "Preview and lock your PC now"
+        Me.LockSystemButton.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
+        Me.LockSystemButton.Image = CType(resources.GetObject("btiEffect.Image"), System.Drawing.Image)
+        Me.LockSystemButton.ImageFixedSize = New System.Drawing.Size(24, 24)
+        Me.LockSystemButton.Name = "btiEffect"
+        Me.LockSystemButton.Text = "Lock PC now"
+        Me.LockSystemButton.Tooltip = "Preview and lock your PC now"
         '
         'OptionsButton
         '
@@ -428,7 +428,7 @@ Partial Class frmMain
     Friend WithEvents DeleteSelectedImageButton As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents DeleteSelectedFilesButton As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents PreviewButton As DevComponents.DotNetBar.ButtonItem
-    Friend WithEvents EffectButton As DevComponents.DotNetBar.ButtonItem
+    Friend WithEvents LockSystemButton As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents ExitButton As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents OptionsButton As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents OtherBar As DevComponents.DotNetBar.Bar

@@ -9,7 +9,7 @@ Partial Public Class frmMain
     Private _lastSelectedIndex As Integer = 0
     Private _selectedFilePath As String
     Private _fileCount As Integer
-    Private _allowDuplicates As Boolean
+    Private _addBingImages As Boolean
     Private _sortOrder As String
     Private _persistSettings As Boolean
     Public Sub New()
@@ -142,7 +142,7 @@ Partial Public Class frmMain
 
         End Try
         Try
-            _allowDuplicates = _settings(Core.Folder.Setting.XMLNodeNAme.MainForm.AddBingImages)
+            _addBingImages = _settings(Core.Folder.Setting.XMLNodeNAme.MainForm.AddBingImages)
 
         Catch ex As Exception
 
@@ -377,7 +377,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OnLockSystemClick(sender As Object, e As EventArgs) Handles EffectButton.Click
+    Private Sub OnLockSystemClick(sender As Object, e As EventArgs) Handles LockSystemButton.Click
         W8MPCL.Shutdown.LockSystem()
     End Sub
 
