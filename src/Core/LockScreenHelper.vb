@@ -13,8 +13,7 @@ Module LockScreenHelper
             ' Any failure in file lookup or setting the image is caught here, so callers never see
             ' an exception.
             Try
-                Dim imagePath As String = filePath
-                Dim imageFile As StorageFile = Await StorageFile.GetFileFromPathAsync(imagePath)
+                Dim imageFile As StorageFile = Await StorageFile.GetFileFromPathAsync(filePath)
 
                 If imageFile IsNot Nothing Then
                     Await LockScreen.SetImageFileAsync(imageFile)

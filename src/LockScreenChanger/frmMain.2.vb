@@ -167,7 +167,7 @@ Partial Public Class frmMain
             End If
 
             ' Index of the image that was set last
-            _settings(MessageResources.GetString(3830)) = _lastSelectedIndex.ToString()
+            _settings(Folder.Setting.XMLNodeNAme.MainForm.CurrentImage) = _lastSelectedIndex.ToString()
         End If
 
     End Function

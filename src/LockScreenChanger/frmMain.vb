@@ -101,7 +101,7 @@ Partial Public Class frmMain
                         If .ToString = "FileListRenderer" Then
                             Continue For
                         End If
-                        RendererComboBox.Items.Add(New RendererInfo(_Type))
+                        RendererComboBox.Items.Add(tmpItem)
                     End With
                 End If
             Next
@@ -268,8 +268,7 @@ Partial Public Class frmMain
 
         If FolderSelectDialog.ShowDialog = DialogResult.OK Then
 
-            Dim tmpFolder As String = FolderSelectDialog.SelectedPath
-            AddFilesFromFolder(tmpFolder)
+            AddFilesFromFolder(FolderSelectDialog.SelectedPath)
         End If
     End Sub
     ''' <summary>
@@ -305,14 +304,14 @@ Partial Public Class frmMain
     ''' through AddFilesFromFolder, so the list is saved once per folder.
     ''' </summary>
     Private Sub OnAddBingImagesClick(sender As Object, e As EventArgs) Handles AddBingImagesButton.Click
-        Dim strBingFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData).ToString & Import.STR_BingFolder
+        Dim strBingFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & Import.STR_BingFolder
         If Directory.Exists(strBingFolder) = False Then
             If Core.AppStartup.StartHidden = False Then
                 MessageBox.Show(Import.STR_MsgHaveNotFoundBingFolder, My.Application.Info.Title, MessageBoxButtons.OK)
             End If
             Exit Sub
         Else
-            Dim strBingPackageFolder = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData).ToString & Import.STR_BingPackageFolder
+            Dim strBingPackageFolder = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & Import.STR_BingPackageFolder
 
             For Each packageFolder In Directory.GetDirectories(strBingPackageFolder, Import.STR_formatBingFolderName)
                 AddFilesFromFolder(packageFolder)
@@ -370,8 +369,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub OnPreviewClick(sender As Object, e As EventArgs) Handles PreviewButton.Click
         Try
-            Dim filename As String = Me.ImageBrowser.SelectedItems.Item(0).FileName
-            System.Diagnostics.Process.Start(filename)
+            System.Diagnostics.Process.Start(Me.ImageBrowser.SelectedItems.Item(0).FileName)
         Catch ex As Exception
 
         End Try
@@ -578,7 +576,7 @@ Partial Public Class frmMain
                 _lastSelectedIndex = Me.ImageBrowser.SelectedItems.Item(0).Index
             End If
 
-            LabelTotalFiles.Text = Import.STR_TotalFiles & CType(Me.ImageBrowser.Items.Count, String)
+            LabelTotalFiles.Text = Import.STR_TotalFiles & Me.ImageBrowser.Items.Count
             If _lastSelectedIndex > Me.ImageBrowser.Items.Count - 1 Then
                 _lastSelectedIndex = 0
             End If
