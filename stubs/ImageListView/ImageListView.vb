@@ -1,5 +1,5 @@
 ' Stand-in for the Manina.Windows.Forms ImageListView control: a small owner-drawn picture browser
-' written from the calls in frmMain.vb, frmMain.2.vb and frmMain.Designer.vb; only the members the
+' written from the calls in frmMain.vb, frmMain.LockScreen.vb and frmMain.Designer.vb; only the members the
 ' program calls.
 Namespace Manina.Windows.Forms
 
