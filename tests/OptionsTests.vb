@@ -16,7 +16,7 @@ Public Class OptionsTests
         Assert.Equal("Order", dlg.OrderComboBox.Text)
 
         dlg.OrderComboBox.Text = "Random"
-        dlg.AllowDuplicatesCheckBox.Checked = True
+        dlg.PreventDuplicatesCheckBox.Checked = True
         dlg.AddBingImageCheckBox.Checked = True
         dlg.OkBtn.PerformClick()
         Assert.True(dlg.IsDisposed)
@@ -35,7 +35,7 @@ Public Class OptionsTests
 
         dlg = New frmOptions
         dlg.Show()
-        Assert.True(dlg.OrderComboBox.Text = "Random" AndAlso dlg.AllowDuplicatesCheckBox.Checked AndAlso dlg.AddBingImageCheckBox.Checked)
+        Assert.True(dlg.OrderComboBox.Text = "Random" AndAlso dlg.PreventDuplicatesCheckBox.Checked AndAlso dlg.AddBingImageCheckBox.Checked)
         dlg.Close()
     End Sub
 
@@ -46,7 +46,7 @@ Public Class OptionsTests
         dlg.Show()
         Assert.Equal("Order", dlg.OrderComboBox.Text)
 
-        dlg.AllowDuplicatesCheckBox.Checked = True
+        dlg.PreventDuplicatesCheckBox.Checked = True
         dlg.CancelBtn.PerformClick()
 
         Assert.Equal("Sideways", Settings(MainForm.SortOrder))

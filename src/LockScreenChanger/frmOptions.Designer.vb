@@ -18,7 +18,7 @@ Partial Class frmOptions
     Friend WithEvents OtherSettingsGroup As System.Windows.Forms.GroupBox
     Friend WithEvents OrderComboBox As System.Windows.Forms.ComboBox
     Friend WithEvents OrderLabel As System.Windows.Forms.Label
-    Friend WithEvents AllowDuplicatesCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents PreventDuplicatesCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents BingImageGroup As System.Windows.Forms.GroupBox
     Friend WithEvents AddBingImageCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents ButtonPanel As System.Windows.Forms.Panel
@@ -28,7 +28,7 @@ Partial Class frmOptions
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.OtherSettingsGroup = New System.Windows.Forms.GroupBox
-        Me.AllowDuplicatesCheckBox = New System.Windows.Forms.CheckBox
+        Me.PreventDuplicatesCheckBox = New System.Windows.Forms.CheckBox
         Me.OrderComboBox = New System.Windows.Forms.ComboBox
         Me.OrderLabel = New System.Windows.Forms.Label
         Me.BingImageGroup = New System.Windows.Forms.GroupBox
@@ -44,7 +44,7 @@ Partial Class frmOptions
         'OtherSettingsGroup
         '
         Me.OtherSettingsGroup.BackColor = System.Drawing.SystemColors.Window
-        Me.OtherSettingsGroup.Controls.Add(Me.AllowDuplicatesCheckBox)
+        Me.OtherSettingsGroup.Controls.Add(Me.PreventDuplicatesCheckBox)
         Me.OtherSettingsGroup.Controls.Add(Me.OrderComboBox)
         Me.OtherSettingsGroup.Controls.Add(Me.OrderLabel)
         Me.OtherSettingsGroup.Location = New System.Drawing.Point(12, 12)
@@ -54,15 +54,15 @@ Partial Class frmOptions
         Me.OtherSettingsGroup.TabStop = False
         Me.OtherSettingsGroup.Text = "Other Settings"
         '
-        'AllowDuplicatesCheckBox
+        'PreventDuplicatesCheckBox
         '
-        Me.AllowDuplicatesCheckBox.AutoSize = True
-        Me.AllowDuplicatesCheckBox.Location = New System.Drawing.Point(26, 80)
-        Me.AllowDuplicatesCheckBox.Name = "AllowDuplicatesCheckBox"
-        Me.AllowDuplicatesCheckBox.Size = New System.Drawing.Size(187, 21)
-        Me.AllowDuplicatesCheckBox.TabIndex = 2
-        Me.AllowDuplicatesCheckBox.Text = "Prevent duplicate downloads"
-        Me.AllowDuplicatesCheckBox.UseVisualStyleBackColor = True
+        Me.PreventDuplicatesCheckBox.AutoSize = True
+        Me.PreventDuplicatesCheckBox.Location = New System.Drawing.Point(26, 80)
+        Me.PreventDuplicatesCheckBox.Name = "PreventDuplicatesCheckBox"
+        Me.PreventDuplicatesCheckBox.Size = New System.Drawing.Size(187, 21)
+        Me.PreventDuplicatesCheckBox.TabIndex = 2
+        Me.PreventDuplicatesCheckBox.Text = "Prevent duplicate downloads"
+        Me.PreventDuplicatesCheckBox.UseVisualStyleBackColor = True
         '
         'OrderComboBox
         '

@@ -18,7 +18,7 @@ Public Class frmOptions
             End Select
 
             ' A non-boolean stored value throws here, skipping the next line.
-            AllowDuplicatesCheckBox.Checked = CBool(Settings.preventDuplicateDownloads)
+            PreventDuplicatesCheckBox.Checked = CBool(Settings.preventDuplicateDownloads)
             AddBingImageCheckBox.Checked = CBool(Settings.addBingImage)
 
         Catch ex As Exception
@@ -31,7 +31,7 @@ Public Class frmOptions
         Try
             Settings.rawSort = OrderComboBox.Text
             ' Stored as "True" or "False", which CBool in Load reads back.
-            Settings.preventDuplicateDownloads = AllowDuplicatesCheckBox.Checked.ToString
+            Settings.preventDuplicateDownloads = PreventDuplicatesCheckBox.Checked.ToString
             Settings.addBingImage = AddBingImageCheckBox.Checked.ToString
         Catch ex As Exception
 
